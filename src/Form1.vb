@@ -1044,7 +1044,7 @@ Next_XMP_Verification_Exit:
                     PictureBox1.ClientSize = New Size(SizeHoriz, SizeVert)
                 End If
 
-                PictureBox1.ImageLocation = CurFile
+                PictureBox1.ImageLocation = CurFile.Replace("\", IO.Path.DirectorySeparatorChar)
                 TxtFile.Text = CurFileShort
                 TxtTitle.Text = TitleString
                 TxtFile.Visible = True
