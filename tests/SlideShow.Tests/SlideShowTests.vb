@@ -1,10 +1,11 @@
 Public Class SlideShowTests
 
     ' Files 1 to 4 lie in the folder itself, in the order the system lists them; the damaged file
-    ' and the lake follow from the subfolders; the _Deleted folder is left out.
+    ' follows from the subfolder trip, then files 6 to 8 from trip/more; _Deleted is left out.
     Private Shared ReadOnly Titles As New Dictionary(Of String, String) From {
         {"a_beach.jpg", "Sunset at the beach"}, {"b_tower.jpg", "Old tower"}, {"c_plain.jpg", "c_plain"},
-        {"e_field.jpg", "e_field"}, {"d_damaged.jpg", "d_damaged"}, {"f_lake.jpg", "Lake in the morning"}}
+        {"e_field.jpg", "e_field"}, {"d_damaged.jpg", "d_damaged"}, {"f_lake.jpg", "Lake in the morning"},
+        {"g_xmp.jpg", "Harbour by night"}, {"h_iptc.jpg", "Market square"}}
 
     ''' <summary>Steps with Next from the first file to the last, noting each file's title.</summary>
     Private Shared Function Walk(show As Show) As Dictionary(Of String, String)
@@ -24,12 +25,12 @@ Public Class SlideShowTests
             Assert.Equal(Titles(show.File), show.Form.TxtTitle.Text)
             Dim files = Walk(show).Keys.ToList()
             Assert.Equal(Titles.Keys.OrderBy(Function(f) f), files.OrderBy(Function(f) f))
-            Assert.Equal({"d_damaged.jpg", "f_lake.jpg"}, files.Skip(4))
+            Assert.Equal("d_damaged.jpg", files(4))
         End Using
     End Sub
 
     <Fact>
-    Public Sub CaptionsComeFromTheDescriptionOrXpCommentElseTheFileName()
+    Public Sub CaptionsComeFromTheDescriptionXpCommentXmpOrIptcElseTheFileName()
         Using show As New Show
             Dim seen = Walk(show)
             Assert.Equal(Titles.OrderBy(Function(t) t.Key), seen.OrderBy(Function(t) t.Key))
@@ -61,10 +62,10 @@ Public Class SlideShowTests
             Assert.Equal(1, show.Index)
             show.Form.BtnPrev.PerformClick()
             Assert.Equal("FIRST FILE", show.Form.TxtTitle.Text)
-            For i = 1 To 6
+            For i = 1 To 8
                 show.Press(Keys.Right)
             Next
-            Assert.Equal(6, show.Index)
+            Assert.Equal(8, show.Index)
             Assert.Equal("LAST FILE", show.Form.TxtTitle.Text)
         End Using
     End Sub
@@ -126,7 +127,7 @@ Public Class SlideShowTests
             Assert.Equal(2, show.Index)
             show.Reply = "#99"
             show.Form.BtnSeek.PerformClick()
-            Assert.Equal(6, show.Index)
+            Assert.Equal(8, show.Index)
         End Using
     End Sub
 
@@ -139,7 +140,7 @@ Public Class SlideShowTests
             Assert.Matches("^Error Displaying .*trip.d_damaged\.jpg  5$", show.Messages.Single())
             Assert.False(show.Form.PictureBox1.Visible)
             show.Form.BtnNext.PerformClick()
-            Assert.Equal("f_lake.jpg", show.File)
+            Assert.Equal(6, show.Index)
             Assert.True(show.Form.PictureBox1.Visible)
         End Using
     End Sub
