@@ -136,7 +136,6 @@ Public Class SlideShowTests
         Using show As New Show
             show.Reply = "#5"
             show.Form.BtnSeek.PerformClick()
-            Show.Wait(1, Function() show.Messages.Any())
             Assert.Matches("^Error Displaying .*trip.d_damaged\.jpg  5$", show.Messages.Single())
             Assert.False(show.Form.PictureBox1.Visible)
             show.Form.BtnNext.PerformClick()
