@@ -63,7 +63,7 @@ Public Class Form1
     End Sub
 
     Private Sub BtnAuto_Click(sender As Object, e As EventArgs) Handles BtnAuto.Click
-        If BtnAuto.Text = "Auto" Then
+        If BtnAuto.Text = "Auto" Or (BtnAuto.Text = "Resume" And Wait = 0) Then   'No delay chosen yet
             LstAuto.Visible = True
             BtnAuto.Text = "Pause"
         ElseIf BtnAuto.Text = "Pause" Then

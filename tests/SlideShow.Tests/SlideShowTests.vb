@@ -74,7 +74,11 @@ Public Class SlideShowTests
     Public Sub AutoAdvancesEachIntervalUntilPausedOrStopped()
         Using show As New Show
             show.Form.BtnAuto.PerformClick()
+            show.Form.BtnAuto.PerformClick()
+            Assert.Equal("Resume", show.Form.BtnAuto.Text)
+            show.Form.BtnAuto.PerformClick()
             Assert.True(show.Form.LstAuto.Visible)
+            Assert.Equal(1, show.Index)
             show.Form.LstAuto.SelectedIndex = 0
             Assert.Equal(2, show.Index)
             show.Form.BtnAuto.PerformClick()
