@@ -285,6 +285,7 @@ Public Class Form1
     End Sub
 
     Public Sub CaptionInput()
+        If nCaptionOld > UBound(CaptByte) Then ReDim CaptByte(nCaptionOld)
         For K = 1 To nCaptionOld
             CaptByte(K) = B1(PositTag(iTag9C9B) + 2 * (K - 1))
         Next K
@@ -698,8 +699,8 @@ Public Class Form1
 
         If nTagEntries(iTag) > 4 Or TagCode(iTag) = 34665 Then 'Tag behaves as a pointer
             Bytes4Num(Order, KK + 8, OffsetTag(iTag))
-            If (PositFFE1End - OffsetTag(iTag)) < (PositTIFF + nTagEntries(iTag)) Then
-                PrintLine(6, CurFileShort, TAB(94), "Tag " & Str(TagCode(iTag)) & " beyond end of FFE1")
+            If PositFFE1End < CLng(PositTIFF) + OffsetTag(iTag) + nTagEntries(iTag) Then
+                Debug.Print(CurFileShort & "  Tag " & Str(TagCode(iTag)) & " beyond end of FFE1")
                 OffsetTag(iTag) = 0         'Tag offset beyond end of FFE1; ignore.
             End If
             PositTag(iTag) = PositTIFF + OffsetTag(iTag)    'Record position of tag
@@ -911,6 +912,7 @@ Next_XMP_Verification_Exit:
 
     Public Sub InputTitle()
         TitleString = ""
+        If nTagEntries(iTag010E) > UBound(CaptByte) Then ReDim CaptByte(nTagEntries(iTag010E))
         For K = 1 To nTagEntries(iTag010E)
             CaptByte(K) = B1(PositTag(iTag010E) + K - 1)
             If CaptByte(K) <> 0 Then

@@ -1,11 +1,13 @@
 Public Class SlideShowTests
 
     ' Files 1 to 4 lie in the folder itself, in the order the system lists them; the damaged file
-    ' follows from the subfolder trip, then files 6 to 8 from trip/more; _Deleted is left out.
+    ' follows from the subfolder trip, then files 6 to 10 from trip/more; _Deleted is left out.
     Private Shared ReadOnly Titles As New Dictionary(Of String, String) From {
         {"a_beach.jpg", "Sunset at the beach"}, {"b_tower.jpg", "Old tower"}, {"c_plain.jpg", "c_plain"},
         {"e_field.jpg", "e_field"}, {"d_damaged.jpg", "d_damaged"}, {"f_lake.jpg", "Lake in the morning"},
-        {"g_xmp.jpg", "Harbour by night"}, {"h_iptc.jpg", "Market square"}}
+        {"g_xmp.jpg", "Harbour by night"}, {"h_iptc.jpg", "Market square"},
+        {"i_coast.jpg", String.Join(" ", Enumerable.Repeat("Along the coast", 20))},
+        {"j_snow.jpg", String.Join(" ", Enumerable.Repeat("Snow on the hills", 16))}}
 
     ''' <summary>Steps with Next from the first file to the last, noting each file's title.</summary>
     Private Shared Function Walk(show As Show) As Dictionary(Of String, String)
@@ -35,6 +37,12 @@ Public Class SlideShowTests
             Dim seen = Walk(show)
             Assert.Equal(Titles.OrderBy(Function(t) t.Key), seen.OrderBy(Function(t) t.Key))
         End Using
+        ' Straight to the long XP comment, before any long description has been read.
+        Using show As New Show
+            show.Reply = "SNOW"
+            show.Form.BtnSeek.PerformClick()
+            Assert.Equal(Titles("j_snow.jpg"), show.Form.TxtTitle.Text)
+        End Using
     End Sub
 
     <Fact>
@@ -62,10 +70,10 @@ Public Class SlideShowTests
             Assert.Equal(1, show.Index)
             show.Form.BtnPrev.PerformClick()
             Assert.Equal("FIRST FILE", show.Form.TxtTitle.Text)
-            For i = 1 To 8
+            For i = 1 To Titles.Count
                 show.Press(Keys.Right)
             Next
-            Assert.Equal(8, show.Index)
+            Assert.Equal(Titles.Count, show.Index)
             Assert.Equal("LAST FILE", show.Form.TxtTitle.Text)
         End Using
     End Sub
@@ -131,7 +139,7 @@ Public Class SlideShowTests
             Assert.Equal(2, show.Index)
             show.Reply = "#99"
             show.Form.BtnSeek.PerformClick()
-            Assert.Equal(8, show.Index)
+            Assert.Equal(Titles.Count, show.Index)
         End Using
     End Sub
 
