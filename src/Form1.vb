@@ -859,7 +859,7 @@ Public Class Form1
                 K += 1
                 FileGet(1, B1(II + K), II + K)
             Else
-                GoTo Next_XMP_Verification_Exit
+                Exit While
             End If
         End While
         If K < Len(InsertXMP(1)) Then   'The section is not the adobe XMP section
