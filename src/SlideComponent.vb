@@ -97,7 +97,8 @@ Public Class SlideComponent
             If TypeOf obj Is Grasshopper.Kernel.Special.GH_Group Then
                 groups = obj
                 For narrow As Integer = 0 To nameslist.Count - 1
-                    If nameslist.Item(narrow) = groups.NickName Then
+                    ' Only the first group of a name is kept, so each branch holds one bounds.
+                    If nameslist.Item(narrow) = groups.NickName And Not tree.PathExists(New Grasshopper.Kernel.Data.GH_Path(narrow)) Then
                         tree.Add(groups.Attributes.Bounds, New Grasshopper.Kernel.Data.GH_Path(narrow))
                     End If
                 Next
@@ -109,6 +110,7 @@ Public Class SlideComponent
         If Not tree.BranchCount = nameslist.Count Then
             nameslist.Clear()
             nextslide = False
+            prevslide = False
             AddRuntimeMessage(GH_RuntimeMessageLevel.Warning, "Group not found.")
             Exit Sub
         End If

@@ -31,6 +31,10 @@ Namespace Global.Grasshopper
             End Get
         End Property
 
+        Public Function PathExists(path As Kernel.Data.GH_Path) As Boolean
+            Return Branches.ContainsKey(path)
+        End Function
+
         Public Function AllData() As List(Of T)
             Return Branches.Values.SelectMany(Function(branch) branch).ToList()
         End Function
