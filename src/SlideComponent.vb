@@ -67,10 +67,10 @@ Public Class SlideComponent
 
         If DA.GetDataTree(0, names) Then
             ' AllData(True) skips null items, so empty entries never become names.
-            For Each bran As IGH_Goo In names.AllData(True)
+            For Each item As IGH_Goo In names.AllData(True)
                 Dim value As String = Nothing
 
-                GH_Convert.ToString_Primary(bran, value)
+                GH_Convert.ToString_Primary(item, value)
                 nameslist.Add(value)
             Next
         Else
@@ -90,16 +90,16 @@ Public Class SlideComponent
         Dim bounds As New List(Of RectangleF)
         Dim tree As New DataTree(Of RectangleF)
 
-        Dim groups As Grasshopper.Kernel.Special.GH_Group
+        Dim group As Grasshopper.Kernel.Special.GH_Group
 
         For Each obj As IGH_DocumentObject In Grasshopper.Instances.ActiveCanvas.Document.Objects
-            groups = Nothing
+            group = Nothing
             If TypeOf obj Is Grasshopper.Kernel.Special.GH_Group Then
-                groups = obj
-                For narrow As Integer = 0 To nameslist.Count - 1
+                group = obj
+                For index As Integer = 0 To nameslist.Count - 1
                     ' Only the first group of a name is kept, so each branch holds one bounds.
-                    If nameslist.Item(narrow) = groups.NickName And Not tree.PathExists(New Grasshopper.Kernel.Data.GH_Path(narrow)) Then
-                        tree.Add(groups.Attributes.Bounds, New Grasshopper.Kernel.Data.GH_Path(narrow))
+                    If nameslist.Item(index) = group.NickName And Not tree.PathExists(New Grasshopper.Kernel.Data.GH_Path(index)) Then
+                        tree.Add(group.Attributes.Bounds, New Grasshopper.Kernel.Data.GH_Path(index))
                     End If
                 Next
             End If
@@ -151,16 +151,16 @@ Public Class SlideComponent
             ' (-15,-15).
             Dim rect As New RectangleF(bounds(currSlide).X - gap, bounds(currSlide).Y - gap, bounds(currSlide).Width + (gap * 2), bounds(currSlide).Height + (gap * 2))
 
-            Dim co As Single
+            Dim zoom As Single
             ' Fits the tighter side: a 200x100 rectangle on an 800x600 canvas gives 0.5 below
             ' 0.75, so zoom is 800/200 = 4.
             If rect.Height / rect.Width > canvas.Height / canvas.Width Then
-                co = (canvas.Height) / rect.Height
+                zoom = (canvas.Height) / rect.Height
             Else
-                co = (canvas.Width) / rect.Width
+                zoom = (canvas.Width) / rect.Width
             End If
 
-            Dim view As New Grasshopper.GUI.Canvas.GH_NamedView("OO", New PointF(rect.X + rect.Width / 2, rect.Y + rect.Height / 2), co, 1)
+            Dim view As New Grasshopper.GUI.Canvas.GH_NamedView("OO", New PointF(rect.X + rect.Width / 2, rect.Y + rect.Height / 2), zoom, 1)
 
             view.SetToViewport(Grasshopper.Instances.ActiveCanvas, 500)
         End If

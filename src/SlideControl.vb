@@ -16,10 +16,10 @@ Imports System.Windows.Forms
 Public Class SlideControl
 
     Private ownerGuid As Guid           'allows one controller to control only one instance
-    Private slidec As Integer           'the current slide number
+    Private lastSlide As Integer        'the last slide number, shown as the total
     
     'closes the window when (x) is clicked
-    Private Sub slidecontrol_close(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub SlideControl_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling the close and hiding keeps this same form alive. The component can then show
         ' it again on the next double-click, which a closed, disposed form could not do.
         e.Cancel = True
@@ -36,10 +36,10 @@ Public Class SlideControl
     End Property
     Public Property slideCount() As Integer
         Get
-            Return slidec
+            Return lastSlide
         End Get
         Set(ByVal value As Integer)
-            slidec = value
+            lastSlide = value
         End Set
     End Property
 
@@ -85,7 +85,7 @@ Public Class SlideControl
     End Sub
 
     'This allows you to type a number directly into the box
-    Private Sub SlideNum_enter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SlideNum.KeyUp
+    Private Sub SlideNum_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SlideNum.KeyUp
         ' Enter is read on KeyUp here, while the arrows are read on KeyDown at form level. With
         ' KeyPreview on, Left and Right typed in this box also change slides.
         If e.KeyCode = Windows.Forms.Keys.Enter Then
@@ -120,14 +120,14 @@ Public Class SlideControl
         End If
     End Sub
     'Whenever you click on the "current slide" textbox then it clears the box automatically
-    Private Sub SlideNum_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SlideNum.Click
+    Private Sub SlideNum_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SlideNum.Click
         ' Clearing on click means a typed number replaces the shown one instead of being appended
         ' to it.
         SlideNum.Clear()
     End Sub
 
     'Allows you to hit the arrow keys to go back and forth
-    Private Sub SlideControl_arr(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub SlideControl_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Windows.Forms.Keys.Left Then
             For Each comp As IGH_DocumentObject In Instances.ActiveCanvas.Document.Objects
                 If ownerGuid = Nothing Then
