@@ -93,7 +93,6 @@ Public Class SlideComponent
         Dim group As Grasshopper.Kernel.Special.GH_Group
 
         For Each obj As IGH_DocumentObject In Grasshopper.Instances.ActiveCanvas.Document.Objects
-            group = Nothing
             If TypeOf obj Is Grasshopper.Kernel.Special.GH_Group Then
                 group = obj
                 For index As Integer = 0 To nameslist.Count - 1
@@ -155,14 +154,14 @@ Public Class SlideComponent
             ' Fits the tighter side: a 200x100 rectangle on an 800x600 canvas gives 0.5 below
             ' 0.75, so zoom is 800/200 = 4.
             If rect.Height / rect.Width > canvas.Height / canvas.Width Then
-                zoom = (canvas.Height) / rect.Height
+                zoom = canvas.Height / rect.Height
             Else
-                zoom = (canvas.Width) / rect.Width
+                zoom = canvas.Width / rect.Width
             End If
 
             Dim view As New Grasshopper.GUI.Canvas.GH_NamedView("OO", New PointF(rect.X + rect.Width / 2, rect.Y + rect.Height / 2), zoom, 1)
 
-            view.SetToViewport(Grasshopper.Instances.ActiveCanvas, 500)
+            view.SetToViewport(canvas, 500)
         End If
 
         ' Names are rebuilt on every solve, and the flags are cleared so a recompute without a

@@ -51,10 +51,9 @@ Public Class SlideControl
             If ownerGuid = Nothing Then
                 Exit Sub
             End If
-            If (comp.InstanceGuid = ownerGuid) Then
-                Dim slider As SlideComponent = Nothing
-                slider = TryCast(comp, SlideComponent)
-                If (Not slider Is Nothing) Then
+            If comp.InstanceGuid = ownerGuid Then
+                Dim slider As SlideComponent = TryCast(comp, SlideComponent)
+                If slider IsNot Nothing Then
                     ' The flag is set before ExpireSolution(True) so the solution it triggers
                     ' already sees the request.
                     slider.prevslide = True
@@ -72,10 +71,9 @@ Public Class SlideControl
             If ownerGuid = Nothing Then
                 Exit Sub
             End If
-            If (comp.InstanceGuid = ownerGuid) Then
-                Dim slider As SlideComponent = Nothing
-                slider = TryCast(comp, SlideComponent)
-                If (Not slider Is Nothing) Then
+            If comp.InstanceGuid = ownerGuid Then
+                Dim slider As SlideComponent = TryCast(comp, SlideComponent)
+                If slider IsNot Nothing Then
                     slider.nextslide = True
                     slider.ExpireSolution(True)
                 End If
@@ -103,10 +101,9 @@ Public Class SlideControl
                 If ownerGuid = Nothing Then
                     Exit Sub
                 End If
-                If (comp.InstanceGuid = ownerGuid) Then
-                    Dim slider As SlideComponent = Nothing
-                    slider = TryCast(comp, SlideComponent)
-                    If (Not slider Is Nothing) Then
+                If comp.InstanceGuid = ownerGuid Then
+                    Dim slider As SlideComponent = TryCast(comp, SlideComponent)
+                    If slider IsNot Nothing Then
                         ' The stored index is one below the typed number, paired with a forward
                         ' step. Typing 5 stores 4, and typing 0 stores -1.
                         slider.currSlide = num - 1
@@ -133,10 +130,9 @@ Public Class SlideControl
                 If ownerGuid = Nothing Then
                     Exit Sub
                 End If
-                If (comp.InstanceGuid = ownerGuid) Then
-                    Dim slider As SlideComponent = Nothing
-                    slider = TryCast(comp, SlideComponent)
-                    If (Not slider Is Nothing) Then
+                If comp.InstanceGuid = ownerGuid Then
+                    Dim slider As SlideComponent = TryCast(comp, SlideComponent)
+                    If slider IsNot Nothing Then
                         slider.prevslide = True
                         slider.ExpireSolution(True)
                     End If
@@ -149,10 +145,9 @@ Public Class SlideControl
                 If ownerGuid = Nothing Then
                     Exit Sub
                 End If
-                If (comp.InstanceGuid = ownerGuid) Then
-                    Dim slider As SlideComponent = Nothing
-                    slider = TryCast(comp, SlideComponent)
-                    If (Not slider Is Nothing) Then
+                If comp.InstanceGuid = ownerGuid Then
+                    Dim slider As SlideComponent = TryCast(comp, SlideComponent)
+                    If slider IsNot Nothing Then
                         slider.nextslide = True
                         slider.ExpireSolution(True)
                     End If
