@@ -466,14 +466,9 @@ Public Class Form1
 
     Public Sub DirectoryListReader(directoryPath As String)
         Dim Array() As String = System.IO.Directory.GetFiles(directoryPath)
-        Dim fileNames As New List(Of String)
-        Dim filePaths As New List(Of String)
         Dim Extension As String
         For Each str As String In Array
-            filePaths.Add(str)
-            fileNames.Add(System.IO.Path.GetFileName(str))
             Dim fileSelected As IO.FileInfo = New IO.FileInfo(str)
-            Extension = ""
             Extension = System.IO.Path.GetExtension(str)
 
             If Extension = ".jpg" Then
@@ -622,8 +617,6 @@ Public Class Form1
                 Exit While
             End If
         End While
-        If PositTIFF = 0 Then   'No data in FFE1 marker
-        End If
         If II < 20 Then
             FileClose(1)
             ErrorMsg = "Empty file " & CurFile
@@ -645,7 +638,6 @@ Public Class Form1
             End
         End If
 
-        Dim Result As Boolean = True
         FileOpen(5, RunFileName, OpenMode.Input)
     End Sub
 
@@ -684,8 +676,6 @@ Public Class Form1
             Case Else
                 BTagMult(iTag) = 0
                 nError += 1
-                If nError < 5 And iTag <= nTagOld Then
-                End If
         End Select
 
         Bytes4Num(Order, KK + 4, Count)
@@ -751,7 +741,6 @@ Public Class Form1
         nTagShort = 0US
         nTagOld = 0US
         nTagTotal = 0US
-        nTagShort = 0US
         nTag8769 = 0US
         nError = 0US
         nHoriz = 0US
@@ -775,7 +764,6 @@ Public Class Form1
         CaptXMP = ""
         CaptIPTC = ""
         CaptionString = ""
-        TitleString = ""
         ErrorMsg = ""
     End Sub
 
@@ -866,7 +854,6 @@ Public Class Form1
             PositXMP = 0    'If not XMP, suppress this section.
             OffsetXMP = 0
         End If
-Next_XMP_Verification_Exit:
     End Sub
 
     Public Sub InputFFC0()
