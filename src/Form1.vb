@@ -21,7 +21,7 @@ Public Class Form1
     Public nDirectory, iDirectory As UInt16
     Public iFile, iLast As UInt16
     Dim nTagOld, nTagTotal, nTagShort, nTag8769, nTitleOld, nError, nTry, nOrient, nArray, iTag, iTagError, _
-    iTag00FE, iTag0100, iTag0101, ITag0112, iTag010E, itag011A, itag011B, iTag9C9B, iTag8769, iTag0131, iTag0132, iTag9003, iTagLast As UInt16
+    iTag00FE, iTag0100, iTag0101, iTag0112, iTag010E, iTag011A, iTag011B, iTag9C9B, iTag8769, iTag0131, iTag0132, iTag9003, iTagLast As UInt16
     Public II, JJ, IIError, IINext As UInt32
     Dim PositFFE1End, PositFFE1Last As UInt32
     Dim PositIPTC, PositXMP, PositCaptXMP, PositEndXMP As UInt32
@@ -733,8 +733,8 @@ Public Class Form1
         iTag0100 = 0US
         iTag0101 = 0US
         iTag010E = 0US
-        itag011A = 0US
-        itag011B = 0US
+        iTag011A = 0US
+        iTag011B = 0US
         iTag0131 = 0US
         iTag0132 = 0US
         iTag9003 = 0US
@@ -925,11 +925,11 @@ Public Class Form1
     End Sub
 
     Public Sub OrientationFind()
-        If ITag0112 > 0 Then
+        If iTag0112 > 0 Then
             If Order = 1 Then
-                nOrient = B1(PositTag(ITag0112) + 11)
+                nOrient = B1(PositTag(iTag0112) + 11)
             ElseIf Order = 2 Then
-                nOrient = B1(PositTag(ITag0112) + 8)
+                nOrient = B1(PositTag(iTag0112) + 8)
             End If
         End If
     End Sub
@@ -1120,7 +1120,7 @@ Public Class Form1
 
         ElseIf TagCode(iTag) = 274 Then  ' Orientation code 
 
-            ITag0112 = iTag
+            iTag0112 = iTag
 
         ElseIf TagCode(iTag) = &H9C9B Then
 
@@ -1261,9 +1261,9 @@ Public Class Form1
             End If
             Aspect = nVert / nHoriz
 
-        ElseIf itag011A > 0 And itag011B > 0 Then
-            Bytes4Num(Order, PositTag(itag011A) + 8, ResHoriz)
-            Bytes4Num(Order, PositTag(itag011B) + 8, ResVert)
+        ElseIf iTag011A > 0 And iTag011B > 0 Then
+            Bytes4Num(Order, PositTag(iTag011A) + 8, ResHoriz)
+            Bytes4Num(Order, PositTag(iTag011B) + 8, ResVert)
             Aspect = Aspect * ResVert / ResHoriz
         End If
     End Sub
